@@ -1,0 +1,30 @@
+Imports MySql.Data.MySqlClient
+
+Module Connection
+    ''' <summary>
+    ''' Shared by the whole program.
+    ''' </summary>
+    Public Conn As New MySqlConnection
+    Dim Result As Boolean
+    Dim StrConn As String
+
+
+
+    Function OpenDB() As Boolean
+        Try
+            ' Only a closed connection is opened; in any other state the previous Result is
+            ' returned unchanged.
+            If Conn.State = ConnectionState.Closed Then
+                ' Substitua com os detalhes reais do seu banco de dados MySQL
+                StrConn = "server=203.0.113.10;user id=YOUR_DB_USER;Password=YOUR_DB_PASSWORD;database=weblurk_db;sslMode=Required"
+
+                Conn.ConnectionString = StrConn
+                Conn.Open()
+                Result = True
+            End If
+        Catch ex As Exception
+            Result = False
+        End Try
+        Return Result
+    End Function
+End Module
