@@ -5,8 +5,8 @@ Public NotInheritable Class Arquivo
     ''' Each call builds a new connection; the caller owns it and must dispose it.
     ''' </summary>
     Private Shared Function ObterConexao() As MySqlConnection
-        ' Substitua com os detalhes reais do seu banco de dados MySQL
-        Dim connectionString As String = "server=203.0.113.10;user id=YOUR_DB_USER;Password=YOUR_DB_PASSWORD;database=weblurk_db;sslMode=Required"
+        ' A string de conexão fica em My.Settings.ConnectionString (SelreRa.exe.config)
+        Dim connectionString As String = My.Settings.ConnectionString
         Return New MySqlConnection(connectionString)
     End Function
 

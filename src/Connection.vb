@@ -15,8 +15,8 @@ Module Connection
             ' Only a closed connection is opened; in any other state the previous Result is
             ' returned unchanged.
             If Conn.State = ConnectionState.Closed Then
-                ' Substitua com os detalhes reais do seu banco de dados MySQL
-                StrConn = "server=203.0.113.10;user id=YOUR_DB_USER;Password=YOUR_DB_PASSWORD;database=weblurk_db;sslMode=Required"
+                ' A string de conexão fica em My.Settings.ConnectionString (SelreRa.exe.config)
+                StrConn = My.Settings.ConnectionString
 
                 Conn.ConnectionString = StrConn
                 Conn.Open()
