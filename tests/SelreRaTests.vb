@@ -5,7 +5,7 @@ Public Class SelreRaTests
     Implements IDisposable
 
     Const Local = "server=127.0.0.1;user id=YOUR_DB_USER;Password=YOUR_DB_PASSWORD;database=weblurk_db;sslMode=Required"
-    Const PortaFechada = "server=127.0.0.1;port=1;user id=YOUR_DB_USER;Password=YOUR_DB_PASSWORD;database=weblurk_db;sslMode=Required"
+    Const PortaFechada = Local & ";port=1"
     Const Programada = "2 -Executar Live Programada"
     ReadOnly script As String = Path.Combine(Path.GetTempPath(), "selrera-live.sh")
 
