@@ -6,8 +6,7 @@ Public NotInheritable Class Arquivo
     ''' </summary>
     Private Shared Function ObterConexao() As MySqlConnection
         ' A string de conexão fica em My.Settings.ConnectionString (SelreRa.exe.config)
-        Dim connectionString As String = My.Settings.ConnectionString
-        Return New MySqlConnection(connectionString)
+        Return New MySqlConnection(My.Settings.ConnectionString)
     End Function
 
     ''' <summary>
