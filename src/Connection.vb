@@ -6,7 +6,6 @@ Module Connection
     ''' </summary>
     Public Conn As New MySqlConnection
     Dim Result As Boolean
-    Dim StrConn As String
 
 
 
@@ -16,9 +15,7 @@ Module Connection
             ' returned unchanged.
             If Conn.State = ConnectionState.Closed Then
                 ' A string de conexão fica em My.Settings.ConnectionString (SelreRa.exe.config)
-                StrConn = My.Settings.ConnectionString
-
-                Conn.ConnectionString = StrConn
+                Conn.ConnectionString = My.Settings.ConnectionString
                 Conn.Open()
                 Result = True
             End If
